@@ -33,7 +33,7 @@ Partial Class EMR_AdmissionHistory
                 txtDiagnosis.Focus()
                 Exit Sub
             End If
-            If Val(txtApprCost.Value) = 0 Then
+            If Val(txtApprCost.Value) <= 0 Then
                 RunScript("ShowError('Warning','Enter valid amount for approximate cost');")
                 txtApprCost.Focus()
                 Exit Sub
@@ -47,22 +47,22 @@ Partial Class EMR_AdmissionHistory
             admsnobj.VSC_SLNO = Request("VisitNo")
             genFun.ConvertToDate(Request("visitDate"), admsnobj.VisitDate, "dd/MM/yyyy")
             admsnobj.AHC_PTYPE = Request("OPIP")
-            admsnobj.AHC_COMPLAINTS = Me.txtComplaints.Value.Replace("'", "''")
-            admsnobj.AHC_DIAGNOSIS = Me.txtDiagnosis.Value.Replace("'", "''")
-            admsnobj.AHC_HISTORY = Me.txtHistory.Value.Replace("'", "''")
+            admsnobj.AHC_COMPLAINTS = Me.txtComplaints.Value
+            admsnobj.AHC_DIAGNOSIS = Me.txtDiagnosis.Value
+            admsnobj.AHC_HISTORY = Me.txtHistory.Value
             admsnobj.AHN_RESPIRATION = Val(Me.txtRR.Value)
             admsnobj.AHN_TEMPRATURE = Val(Me.txtTEMP.Value)
             admsnobj.AHN_PULSE = Val(Me.txtPULSE.Value)
             admsnobj.AHN_SBP = Val(Me.txtSBP.Value)
             admsnobj.AHN_DBP = Val(Me.txtDBP.Value)
             admsnobj.AHN_WEIGHT = Val(Me.txtWEIGHT.Value)
-            admsnobj.AHC_EXAM = Me.txtGeneral.Value.Replace("'", "''")
+            admsnobj.AHC_EXAM = Me.txtGeneral.Value
             admsnobj.AHC_ISOLATION = txtIsolation.SelectedValue
             admsnobj.AHC_VITALSIGN = txtVitalSigns.SelectedValue
             admsnobj.AHC_ACTIVITY = txtActivity.SelectedValue
             admsnobj.AHC_DIET = txtDiet.SelectedValue
             admsnobj.AHN_COST = Val(txtApprCost.Value)
-            admsnobj.AHC_PLAN = txtCarePlan.Value.Replace("'", "''")
+            admsnobj.AHC_PLAN = txtCarePlan.Value
             admsnobj.AHC_PDOCODE = hdnPreparedDocode.Value
             If opconsultationBLL.SaveAdmissionHistory(admsnobj) Then
                 RunScript("ShowError('Info', 'Data saved successfully');$('#btnShowPrint').removeAttr('disabled');")

@@ -8,6 +8,7 @@ Namespace ASP
     <CompilerGlobalScope()>
     Public Class emr_admissionhistory_aspx
         Inherits Global.EMR_AdmissionHistory
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object
