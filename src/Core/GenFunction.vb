@@ -26,7 +26,7 @@ Namespace Cylaza.Mediware.CAS.Core
         End Function
 
         ''' <summary>The file that AddToLogFile writes to.</summary>
-        Public Shared ReadOnly Property LogFile As String
+        Private Shared ReadOnly Property LogFile As String
             Get
                 Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Logs", "ErrorLog.txt")
             End Get
