@@ -72,6 +72,7 @@ Partial Class EMR_AdmissionHistory
             End If
         Catch ex As Exception
             genFun.AddToLogFile("Method : " & MethodBase.GetCurrentMethod().Name & " , Exception: " + ex.Message & " Exception Path : " + Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Info', 'Failed to save');")
         End Try
 
     End Sub
@@ -135,9 +136,9 @@ Partial Class EMR_AdmissionHistory
 
                             End If
                             If Not (IsDBNull(dr("ICC_ORGICDCODE"))) Then
-                                sb.Append(dr("ICC_ORGICDCODE") & " - " & dr("ICD_DESC") & " </div>")
+                                sb.AppendLine(dr("ICC_ORGICDCODE") & " - " & dr("ICD_DESC"))
                             Else
-                                sb.Append(dr("ICD_CODE") & " - " & dr("ICD_DESC") & " </div>")
+                                sb.AppendLine(dr("ICD_CODE") & " - " & dr("ICD_DESC"))
                             End If
 
                         Next
@@ -176,13 +177,14 @@ Partial Class EMR_AdmissionHistory
                     Dim dt As New DataTable
                     dt = vitalsBLL.RetrieveByVisitDateinRightPanel(Request("pt_no"), 10, DateTime.MinValue)
                     If dt.Rows.Count > 0 Then
-                        If dt.Select("TEMPERATURE<>0 or PULSE<>0 or RESPIRATION<>0 or SBP<>0 or DBP<>0 or WEIGHT<>0", "ENT_DATE desc").Length > 0 Then
-                            txtRR.Value = dt.Rows(0)("RESPIRATION") & ""
-                            txtPULSE.Value = dt.Rows(0)("PULSE") & ""
-                            txtTEMP.Value = dt.Rows(0)("TEMPERATURE") & ""
-                            txtSBP.Value = dt.Rows(0)("SBP") & ""
-                            txtDBP.Value = dt.Rows(0)("DBP") & ""
-                            txtWEIGHT.Value = dt.Rows(0)("WEIGHT") & ""
+                        Dim vitals As DataRow() = dt.Select("TEMPERATURE<>0 or PULSE<>0 or RESPIRATION<>0 or SBP<>0 or DBP<>0 or WEIGHT<>0", "ENT_DATE desc")
+                        If vitals.Length > 0 Then
+                            txtRR.Value = vitals(0)("RESPIRATION") & ""
+                            txtPULSE.Value = vitals(0)("PULSE") & ""
+                            txtTEMP.Value = vitals(0)("TEMPERATURE") & ""
+                            txtSBP.Value = vitals(0)("SBP") & ""
+                            txtDBP.Value = vitals(0)("DBP") & ""
+                            txtWEIGHT.Value = vitals(0)("WEIGHT") & ""
                         End If
                     End If
 
@@ -200,9 +202,9 @@ Partial Class EMR_AdmissionHistory
 
                             End If
                             If Not (IsDBNull(dr("ICC_ORGICDCODE"))) Then
-                                sb.Append(dr("ICC_ORGICDCODE") & " - " & dr("ICD_DESC") & " </div>")
+                                sb.AppendLine(dr("ICC_ORGICDCODE") & " - " & dr("ICD_DESC"))
                             Else
-                                sb.Append(dr("ICD_CODE") & " - " & dr("ICD_DESC") & " </div>")
+                                sb.AppendLine(dr("ICD_CODE") & " - " & dr("ICD_DESC"))
                             End If
 
                         Next
@@ -215,13 +217,14 @@ Partial Class EMR_AdmissionHistory
                     Dim dt As New DataTable
                     dt = vitalsBLL.RetrieveVitalsPanicAlertIP(Request("IPNO"))
                     If dt.Rows.Count > 0 Then
-                        If dt.Select("TEMPERATURE<>0 or PULSE<>0 or RESPIRATION<>0 or SBP<>0 or DBP<>0 or WEIGHT<>0", "ENT_DATE desc").Length > 0 Then
-                            txtRR.Value = dt.Rows(0)("RESPIRATION") & ""
-                            txtPULSE.Value = dt.Rows(0)("PULSE") & ""
-                            txtTEMP.Value = dt.Rows(0)("TEMPERATURE") & ""
-                            txtSBP.Value = dt.Rows(0)("SBP") & ""
-                            txtDBP.Value = dt.Rows(0)("DBP") & ""
-                            txtWEIGHT.Value = dt.Rows(0)("WEIGHT") & ""
+                        Dim vitals As DataRow() = dt.Select("TEMPERATURE<>0 or PULSE<>0 or RESPIRATION<>0 or SBP<>0 or DBP<>0 or WEIGHT<>0", "ENT_DATE desc")
+                        If vitals.Length > 0 Then
+                            txtRR.Value = vitals(0)("RESPIRATION") & ""
+                            txtPULSE.Value = vitals(0)("PULSE") & ""
+                            txtTEMP.Value = vitals(0)("TEMPERATURE") & ""
+                            txtSBP.Value = vitals(0)("SBP") & ""
+                            txtDBP.Value = vitals(0)("DBP") & ""
+                            txtWEIGHT.Value = vitals(0)("WEIGHT") & ""
                         End If
                     End If
                 End If

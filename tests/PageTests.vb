@@ -29,11 +29,12 @@ Public Class PageTests
             "(@key, 'PRESENTINGCOMPLAINT', 'Since Monday'), (@key, 'LOCALEXAM', 'Crepitations'), (@key, 'TREATMENTPLAN', 'Antibiotics')",
             patient, plain, withOriginal, doctor)
         Sql("INSERT INTO VITALS (PT_NO, ENT_DATE, RESPIRATION, PULSE, TEMPERATURE, SBP, DBP, WEIGHT) VALUES " &
-            "(@p0, '2026-01-01 08:00', 16, 70, 98, 110, 70, 60), (@p0, '2026-01-02 08:00', 22, 104, 101.5, 140, 90, 61)", patient)
+            "(@p0, '2026-01-01 08:00', 16, 70, 98, 110, 70, 60), (@p0, '2026-01-02 08:00', 22, 104, 101.5, 140, 90, 61), " &
+            "(@p0, '2026-01-03 08:00', 0, 0, 0, 0, 0, 0)", patient)
 
         Dim html As String = client.GetStringAsync(PageUrl("Pt_No=" & patient & "&VisitNo=V1&DoCode=" & doctor & "&OPIP=OP")).Result
 
-        Assert.Equal("? J18.9 - Pneumonia </div>" & plain & " - Asthma </div>Dehydration" & vbLf, Field(html, "txtDiagnosis"))
+        Assert.Equal("? J18.9 - Pneumonia" & vbLf & plain & " - Asthma" & vbLf & "Dehydration" & vbLf, Field(html, "txtDiagnosis"))
         Assert.Equal({"Fever" & vbLf & "Cough" & vbLf, "Since Monday" & vbLf, "Crepitations" & vbLf, "Antibiotics" & vbLf},
                      {"txtComplaints", "txtHistory", "txtGeneral", "txtCarePlan"}.Select(Function(id) Field(html, id)))
         Assert.Equal({"22", "104", "101.5", "140", "90", "61"}, {"txtRR", "txtPULSE", "txtTEMP", "txtSBP", "txtDBP", "txtWEIGHT"}.Select(Function(id) Field(html, id)))
@@ -48,11 +49,12 @@ Public Class PageTests
             "INSERT INTO IPDIAGNOSIS (IPN_KEY, PT_NO, DOCODE, ICD_CODE, ICD_TYPE, ICD_LEVEL) VALUES (LAST_INSERT_ID(), @p1, @p2, @p3, 1, 1)",
             admission, patient, doctor, code)
         Sql("INSERT INTO VITALS (PT_NO, IP_NO, ENT_DATE, RESPIRATION, PULSE, TEMPERATURE, SBP, DBP, WEIGHT) VALUES " &
-            "(@p0, @p1, '2026-01-02 08:00', 19, 90, 99.5, 100, 60, 48), (@p0, NULL, '2026-01-03 08:00', 30, 30, 30, 30, 30, 30)", patient, admission)
+            "(@p0, @p1, '2026-01-02 08:00', 19, 90, 99.5, 100, 60, 48), (@p0, NULL, '2026-01-03 08:00', 30, 30, 30, 30, 30, 30), " &
+            "(@p0, @p1, '2026-01-04 08:00', 0, 0, 0, 0, 0, 0)", patient, admission)
 
         Dim html As String = client.GetStringAsync(PageUrl("Pt_No=" & patient & "&IPno=" & admission & "&VisitNo=V2&DoCode=" & doctor & "&OPIP=IP")).Result
 
-        Assert.Equal("? " & code & " - Anaemia </div>Malnutrition" & vbLf, Field(html, "txtDiagnosis"))
+        Assert.Equal("? " & code & " - Anaemia" & vbLf & "Malnutrition" & vbLf, Field(html, "txtDiagnosis"))
         Assert.Equal({"19", "90", "99.5", "100", "60", "48"}, {"txtRR", "txtPULSE", "txtTEMP", "txtSBP", "txtDBP", "txtWEIGHT"}.Select(Function(id) Field(html, id)))
     End Sub
 
